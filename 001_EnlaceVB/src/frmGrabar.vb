@@ -131,7 +131,7 @@ Public Class frmGrabar
                         folder.Files.Add(nFich)
                     Else
                         ' Es fichero de carpeta
-                        Dim aCarpetas() As String = aFolder(i).Split("\", CuentaChar(aFolder(i).Trim, "\"))
+                        Dim aCarpetas() As String = aFolder(i).Split("\".ToCharArray, CuentaChar(aFolder(i).Trim, "\"))
                         Dim nFolder As NEROLib.NeroFolder
                         ' Comprobamos si existe la carpeta raiz de este fichero
                         If folder.Folders.Count = 0 Then
