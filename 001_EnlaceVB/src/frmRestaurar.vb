@@ -51,6 +51,9 @@ Public Class frmRestaurar
 			MessageBox.Show("No existe la carpeta de destino", "Restaurar copias", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 			Exit Sub
 		End If
+		' A full path, because Mono maps the backslashes of a relative one for copying but not for
+		' the attributes set after each copy.
+		Me.txtDestino.Text = Path.GetFullPath(Me.txtDestino.Text)
 		
 		dRespuesta = MessageBox.Show("Se va a restaurar la copia de seguridad en el carpeta seleccionada." & Chr(13) & "Los archivos existentes en dicho directorio se sobreescribirán." & Chr(13) & "¿ Desea continuar ?", "Restaurar copias", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
 		' Closing the box with its X button also returns Cancel.
