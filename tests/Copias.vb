@@ -5,10 +5,9 @@ Imports EnlaceVB
 ''' disc in recorder E is the folder "E:" of a temporary working folder.
 ''' </summary>
 Public Class Copias
-    Implements IDisposable
+    Inherits ConCarpeta
 
     Private ReadOnly cAnterior As String = Directory.GetCurrentDirectory()
-    Private ReadOnly cCarpeta As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly cDisco As String = Path.Combine(cCarpeta, "E:")
 
     Public Sub New()
@@ -21,17 +20,10 @@ Public Class Copias
         Principal.cCfgFicheroListaEmpresas = Path.Combine(cCarpeta, "ListaEmpresas.txt")
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         Directory.SetCurrentDirectory(cAnterior)
-        Directory.Delete(cCarpeta, True)
+        MyBase.Dispose()
     End Sub
-
-    ''' <summary>Writes cTexto into the file cRuta under the working folder, making its folders.</summary>
-    Private Function Fichero(ByVal cRuta As String, ByVal cTexto As String) As String
-        Fichero = Path.Combine(cCarpeta, cRuta)
-        Directory.CreateDirectory(Path.GetDirectoryName(Fichero))
-        File.WriteAllText(Fichero, cTexto)
-    End Function
 
     Private Function Grabado(ByVal cRuta As String) As String
         Return File.ReadAllText(Path.Combine(cDisco, cRuta))

@@ -7,29 +7,18 @@ Imports EnlaceVB
 ''' the openssl command.
 ''' </summary>
 Public Class Firma
-    Implements IDisposable
+    Inherits ConCarpeta
 
     Private Const CLAVE As String = "secreto"
-    Private ReadOnly cCarpeta As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly cCert As String
     Private ReadOnly cIni As String
 
     Public Sub New()
-        Directory.CreateDirectory(cCarpeta)
         cCert = Fichero("cert.pfx")
         cIni = Fichero("firma.ini")
         Openssl("req -x509 -newkey rsa:2048 -nodes -keyout clave.pem -out cert.pem -days 30 -subj ""/CN=Ana Firmante""")
         Openssl("pkcs12 -export -in cert.pem -inkey clave.pem -out cert.pfx -passout pass:" & CLAVE)
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(cCarpeta, True)
-    End Sub
-
-    Private Function Fichero(ByVal cNombre As String, Optional ByVal cTexto As String = Nothing) As String
-        Fichero = Path.Combine(cCarpeta, cNombre)
-        If cTexto IsNot Nothing Then File.WriteAllText(Fichero, cTexto)
-    End Function
 
     Private Sub Openssl(ByVal cArgumentos As String)
         Dim oInfo As New ProcessStartInfo("openssl", cArgumentos) With {.WorkingDirectory = cCarpeta, .UseShellExecute = False, .RedirectStandardError = True}

@@ -7,9 +7,8 @@ Imports IntercambioConPDA
 ''' storage is a temporary folder named by RAPI_CARPETA.
 ''' </summary>
 Public Class Intercambio
-    Implements IDisposable
+    Inherits ConCarpeta
 
-    Private ReadOnly cCarpeta As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly cPC As String = Path.Combine(cCarpeta, "pc") & Path.DirectorySeparatorChar
     Private ReadOnly cDispositivo As String = Path.Combine(cCarpeta, "dispositivo")
 
@@ -18,16 +17,6 @@ Public Class Intercambio
         Directory.CreateDirectory(cDispositivo)
         Environment.SetEnvironmentVariable("RAPI_CARPETA", cDispositivo)
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(cCarpeta, True)
-    End Sub
-
-    Private Function Fichero(ByVal cRuta As String, ByVal cTexto As String) As String
-        Fichero = Path.Combine(cCarpeta, cRuta)
-        Directory.CreateDirectory(Path.GetDirectoryName(Fichero))
-        File.WriteAllText(Fichero, cTexto)
-    End Function
 
     ''' <summary>The window as Main creates it, with the command line cLinea.</summary>
     Private Function Ventana(ByVal cLinea As String) As frmIntercambio

@@ -50,3 +50,26 @@ Friend Module Pantalla
         Next
     End Sub
 End Module
+
+''' <summary>A temporary folder for a test's files, deleted after the test.</summary>
+Public MustInherit Class ConCarpeta
+    Implements IDisposable
+
+    Protected ReadOnly cCarpeta As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+
+    Protected Sub New()
+        Directory.CreateDirectory(cCarpeta)
+    End Sub
+
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(cCarpeta, True)
+    End Sub
+
+    ''' <summary>The path of cRuta under the folder; with cTexto, the file is written, with its folders.</summary>
+    Protected Function Fichero(ByVal cRuta As String, Optional ByVal cTexto As String = Nothing) As String
+        Fichero = Path.Combine(cCarpeta, cRuta)
+        If cTexto Is Nothing Then Exit Function
+        Directory.CreateDirectory(Path.GetDirectoryName(Fichero))
+        File.WriteAllText(Fichero, cTexto)
+    End Function
+End Class
