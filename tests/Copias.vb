@@ -7,22 +7,15 @@ Imports EnlaceVB
 Public Class Copias
     Inherits ConCarpeta
 
-    Private ReadOnly cAnterior As String = Directory.GetCurrentDirectory()
     Private ReadOnly cDisco As String = Path.Combine(cCarpeta, "E:")
 
     Public Sub New()
         Directory.CreateDirectory(cDisco)
-        Directory.SetCurrentDirectory(cCarpeta)
-        Principal.cRutaGestplus = Path.Combine(cCarpeta, "gest") & "\"
+        Principal.cRutaGestplus = Fichero("gest") & "\"
         Principal.lEsVersion9 = True
-        Principal.cCfgFicheroListaGrabar = Path.Combine(cCarpeta, "ListaGrabar.txt")
-        Principal.cCfgFicheroEstructura = Path.Combine(cCarpeta, "Estructura.txt")
-        Principal.cCfgFicheroListaEmpresas = Path.Combine(cCarpeta, "ListaEmpresas.txt")
-    End Sub
-
-    Public Overrides Sub Dispose()
-        Directory.SetCurrentDirectory(cAnterior)
-        MyBase.Dispose()
+        Principal.cCfgFicheroListaGrabar = Fichero("ListaGrabar.txt")
+        Principal.cCfgFicheroEstructura = Fichero("Estructura.txt")
+        Principal.cCfgFicheroListaEmpresas = Fichero("ListaEmpresas.txt")
     End Sub
 
     Private Function Grabado(ByVal cRuta As String) As String

@@ -51,17 +51,22 @@ Friend Module Pantalla
     End Sub
 End Module
 
-''' <summary>A temporary folder for a test's files, deleted after the test.</summary>
+''' <summary>
+''' A temporary folder for a test's files, and its working folder while it runs; deleted after it.
+''' </summary>
 Public MustInherit Class ConCarpeta
     Implements IDisposable
 
     Protected ReadOnly cCarpeta As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    Private ReadOnly cAnterior As String = Directory.GetCurrentDirectory()
 
     Protected Sub New()
         Directory.CreateDirectory(cCarpeta)
+        Directory.SetCurrentDirectory(cCarpeta)
     End Sub
 
-    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.SetCurrentDirectory(cAnterior)
         Directory.Delete(cCarpeta, True)
     End Sub
 
