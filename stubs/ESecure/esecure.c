@@ -52,6 +52,10 @@ static int lee_fichero(const char *ruta, Bloque *b)
     if (!f) return 0;
     fseek(f, 0, SEEK_END);
     long n = ftell(f);
+    if (n < 0) {
+        fclose(f);
+        return 0;
+    }
     fseek(f, 0, SEEK_SET);
     b->datos = malloc(n + 1);
     b->tam = fread(b->datos, 1, n, f);
