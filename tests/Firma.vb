@@ -1,7 +1,5 @@
 Imports EnlaceVB
 
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
 ''' Signing and verifying through the windows, with the ESecure_DLL stand-in and a PKCS#12 made by
 ''' the openssl command.

@@ -1,4 +1,8 @@
 Imports System.Reflection
+
+' The windows share one message loop, so the tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs a window as the program does (Application.Run), answers its message boxes and keeps their
 ''' texts, and takes the user's steps once the window is up, and in each dialog it opens.
