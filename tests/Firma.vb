@@ -36,16 +36,21 @@ Public Class Firma
     <Fact()>
     Public Sub FirmarPDF_al_pulsar_Firmar_firma_el_PDF_y_VerificarFirma_lo_da_por_bueno()
         Dim cPdf As String = Fichero("doc.pdf", "%PDF-1.4" & vbLf & "%%EOF" & vbLf)
-        Dim oVentana As New frmFirmarPDF(cCert, cIni, "Ana Autor", "Conforme", "ana@ejemplo.es", "Calle Mayor 1", cPdf, Chr(255))
+        Dim oVentana As New frmFirmarPDF(cCert, cIni, "José García", "Aprobación", "jose@ejemplo.es", "Logroño", cPdf, Chr(255))
+        Dim cTextos As String = ""
         Ejecuta(oVentana, Sub()
+                              oVentana.txtPass.Text = "otra"
+                              oVentana.btnFirmar.PerformClick()
+                              cTextos = String.Join("|", oVentana.txtAutor.Text, oVentana.txtRazon.Text, oVentana.txtDireccion.Text)
                               oVentana.txtPass.Text = CLAVE
                               oVentana.btnFirmar.PerformClick()
                           End Sub)
-        Assert.Equal({"¿ Desea firmar el fichero ?", "El fichero se ha firmado correctamente."}, Mensajes)
+        Assert.Equal({"¿ Desea firmar el fichero ?", "-7955 - Contraseña no válida", "¿ Desea firmar el fichero ?", "El fichero se ha firmado correctamente."}, Mensajes)
+        Assert.Equal("José García|Aprobación|Logroño", cTextos)
 
         Dim oVerifica As frmVerificarFirma = Verifica("P"c, cPdf)
         Assert.Equal("0 - Firma válida", oVerifica.lblResultado.Text)
-        Assert.Contains("Firmante=""Ana Firmante"" Autor=""Ana Autor"" Razon=""Conforme"" Contacto=""ana@ejemplo.es"" Ubicacion=""Calle Mayor 1""", oVerifica.lblXML.Text)
+        Assert.Contains("Firmante=""Ana Firmante"" Autor=""José García"" Razon=""Aprobación"" Contacto=""jose@ejemplo.es"" Ubicacion=""Logroño""", oVerifica.lblXML.Text)
     End Sub
 
     <Fact()>
@@ -82,7 +87,7 @@ Public Class Firma
 
     <Fact()>
     Public Sub FirmarXML_si_falla_la_firma_devuelve_el_original()
-        Dim cXml As String = Fichero("doc.xml", "sin etiquetas")
+        Dim cXml As String = Fichero("año/doc.xml", "sin etiquetas")
         Dim oVentana As New frmFirmarXML(cCert, cIni, cXml, Chr(255))
         Ejecuta(oVentana, Sub()
                               oVentana.txtPass.Text = CLAVE

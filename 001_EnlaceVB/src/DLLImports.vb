@@ -19,7 +19,7 @@ Friend Module DLLImports
     ''' Takes only the path of the options file, unlike guarda_opciones, which receives every option
     ''' explicitly.
     ''' </summary>
-    Declare Function guarda_opciones_predefinidas Lib "ESecure_DLL.dll" (ByVal ruta_ini As String) As Integer
+    Declare Function guarda_opciones_predefinidas Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini As String) As Integer
 
     '*** Funciones de Cifrado PDF
     Declare Function Cifrar_Cert Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_in_cert As String, ByVal txtContraseñaPDF_in_cert As String) As Integer
@@ -32,15 +32,15 @@ Friend Module DLLImports
     Declare Function Cifrar_Sin_Cert_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal txtContraseñaPDF_in_fichero As String) As Integer
 
     '*** Funciones de Firmado PDF
-    Declare Function Firmar_Cert Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_in_cert As String, ByVal txtContraseñaPDF_in_cert As String, ByVal in_autor As String, ByVal in_razon As String, ByVal in_contact As String, ByVal in_location As String, ByVal in_cifrar As Integer, ByVal in_cifrar_pw As String, ByVal in_certificar As Boolean) As Integer
+    Declare Function Firmar_Cert Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini_opciones As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal txtContraseñaPDF_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal in_autor As String, <MarshalAs(UnmanagedType.LPStr)> ByVal in_razon As String, <MarshalAs(UnmanagedType.LPStr)> ByVal in_contact As String, <MarshalAs(UnmanagedType.LPStr)> ByVal in_location As String, ByVal in_cifrar As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal in_cifrar_pw As String, ByVal in_certificar As Boolean) As Integer
     Declare Function Firmar_Cert_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal in_autor As String, ByVal in_razon As String, ByVal in_contact As String, ByVal in_location As String, ByVal in_cifrar As Integer, ByVal in_cifrar_pw As String, ByVal in_certificar As Boolean) As Integer
 
     '*** Funciones de Verificación PDF
-    Declare Function Verificar Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_in_cert As String, ByVal txtContraseñaPDF_in_cert As String, ByVal txtContraseñaPDF_in_pdf As String, ByVal salida As Byte(), ByVal tam_salida As Integer) As Integer
+    Declare Function Verificar Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini_opciones As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal txtContraseñaPDF_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal txtContraseñaPDF_in_pdf As String, ByVal salida As Byte(), ByVal tam_salida As Integer) As Integer
     Declare Function Verificar_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal txtContraseñaPDF_in_pdf As String, ByVal salida As Byte(), ByVal tam_salida As Integer) As Integer
 
     '*** Funciones de Firmado
-    Declare Function A_Firmar Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal ruta_in_cert As String, ByVal Password_in_cert As String, ByVal chkFirmaSeparada As Boolean, ByVal ruta_in_fichero_Separado As String, ByVal contrafirma As Boolean) As Integer
+    Declare Function A_Firmar Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini_opciones As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_out_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal Password_in_cert As String, ByVal chkFirmaSeparada As Boolean, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero_Separado As String, ByVal contrafirma As Boolean) As Integer
     Declare Function A_Firmar_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal chkFirmaSeparada As Boolean, ByVal ruta_in_fichero_Separado As String, ByVal contrafirma As Boolean) As Integer
 
     '*** Funciones de Contrafirma
@@ -51,7 +51,7 @@ Friend Module DLLImports
     Declare Function A_PreVerificar_Separado Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String) As Integer
     Declare Function A_Verificar Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal ruta_in_cert As String, ByVal txtContraseñaPDF_in_cert As String, ByVal hacer_ex As Boolean, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
     Declare Function A_Verificar_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal hacer_ex As Boolean, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
-    Declare Function A_Verificar_Separado Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_fichero_orig As String, ByVal ruta_in_cert As String, ByVal txtContraseñaPDF_in_cert As String, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
+    Declare Function A_Verificar_Separado Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini_opciones As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_fichero_orig As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal txtContraseñaPDF_in_cert As String, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
     Declare Function A_Verificar_Separado_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal ruta_fichero_orig As String, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
 
     '*** Funciones de Cifrado
@@ -86,10 +86,10 @@ Friend Module DLLImports
     Declare Function Validar_Almacen Lib "ESecure_DLL.dll" (ByVal Indice_Cert As Integer, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
 
     '*** Función de Firma XAdES
-    Declare Function A_Firmar_XML Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal ruta_in_cert As String, ByVal pw_in_cert As String) As Integer
+    Declare Function A_Firmar_XML Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini_opciones As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_out_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal pw_in_cert As String) As Integer
 
     '*** Función de Verificación XAdES
-    Declare Function A_Verificar_XML Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_in_cert As String, ByVal pw_in_cert As String, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
+    Declare Function A_Verificar_XML Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini_opciones As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal pw_in_cert As String, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
 
     '*** Funciones Simples XAdES
     Declare Function A_Firmar_XML_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String) As Integer
@@ -97,7 +97,7 @@ Friend Module DLLImports
 
     '*** Funciones de Inicialización
     Declare Function Inicializar Lib "ESecure_DLL.dll" (ByVal licencia As String, ByVal ruta_licencia_sec As String, ByVal ruta_ini As String, ByVal x As ACallBack, ByVal y As ACallBackPDF) As Integer
-    Declare Function Inicializar_INI Lib "ESecure_DLL.dll" (ByVal ruta_ini As String) As Integer
+    Declare Function Inicializar_INI Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini As String) As Integer
 
     '*** Funciones de Licencia
     Declare Function LCoger_ID Lib "ESecure_DLL.dll" (ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
