@@ -123,11 +123,15 @@ Public Class Copias
         Try
             Directory.CreateDirectory(Path.Combine(cPrograma, "DATOS", "EMP03"))
             File.WriteAllText(Path.Combine(cPrograma, "DATOS", "EMP03", "ABCDEF03.DAT"), "empresa 3")
+            Directory.CreateDirectory(Path.Combine(cPrograma, "DATOS", "INFORMES", "2026"))
+            File.WriteAllText(Path.Combine(cPrograma, "DATOS", "INFORMES", "2026", "enero.txt"), "enero")
+            Directory.CreateDirectory(Path.Combine(cPrograma, "DATOS", "TEMP"))
+            File.WriteAllText(Path.Combine(cPrograma, "DATOS", "TEMP", "x.tmp"), "temporal")
             Dim oCopia As New frmHacerCopias()
             Ejecuta(oCopia, Sub()
                                 oCopia.lstEmpresas.SetItemChecked(3, True)
                                 oCopia.chkConfig.Checked = True
-                                oCopia.chkComprimir.Checked = True
+                                oCopia.chkSubcarpetas.Checked = True
                                 oCopia.txtNom.Text = "Copia"
                                 oCopia.btnAceptar.PerformClick()
                             End Sub, oDialogo:=AddressOf PulsaGrabar)
@@ -142,6 +146,8 @@ Public Class Copias
         Restaura("Copia.zip")
         Assert.Equal("configuración", File.ReadAllText("Destino/configur.dat"))
         Assert.Equal("empresa 3", File.ReadAllText("Destino/DATOS/EMP03/ABCDEF03.DAT"))
+        Assert.Equal("enero", File.ReadAllText("Destino/DATOS/INFORMES/2026/enero.txt"))
+        Assert.False(Directory.Exists("Destino/DATOS/TEMP"))
     End Sub
 
     <Fact()>

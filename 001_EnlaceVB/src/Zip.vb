@@ -14,8 +14,8 @@ Public Module Zip
             Using oZip As ZipFile = ZipFile.Create(cDestino & cNombre & ".zip")
                 oZip.BeginUpdate()
                 For Each cFichero As String In aFicheros
-                    ' SharpZipLib turns "\" into "/" in the entry's name.
-                    If cFichero.Trim <> "" Then oZip.Add(cFichero, cFichero.Replace(cRuta, ""))
+                    ' The path and cRuta may be written with "\" or "/" (Mono's FullName), so both are compared with "/".
+                    If cFichero.Trim <> "" Then oZip.Add(cFichero, cFichero.Replace("\", "/").Replace(cRuta.Replace("\", "/"), ""))
                 Next
                 oZip.CommitUpdate()
             End Using
