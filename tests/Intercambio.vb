@@ -46,6 +46,27 @@ Public Class Intercambio
     End Sub
 
     <Fact()>
+    Public Sub I_de_una_carpeta_que_no_existe_muestra_el_error_y_concluye()
+        Dim oVentana As frmIntercambio = Ventana(Path.Combine(cCarpeta, "no") & "/,\Datos,I")
+        Ejecuta(oVentana, Sub()
+                              oVentana.btnComenzar.PerformClick()
+                              Assert.Equal("Proceso concluido", oVentana.lblTabla.Text)
+                              oVentana.Close()
+                          End Sub)
+        Assert.Equal(1, Mensajes.Count)
+        Assert.Contains(Path.Combine(cCarpeta, "no"), Mensajes(0))
+    End Sub
+
+    <Fact()>
+    Public Sub I_sin_dispositivo_avisa_una_vez_y_cierra_la_ventana()
+        Fichero("pc/a.txt", "uno")
+        Environment.SetEnvironmentVariable("RAPI_CARPETA", Path.Combine(cCarpeta, "desconectado"))
+        Dim oVentana As frmIntercambio = Ventana(cPC & ",\Datos,I")
+        Ejecuta(oVentana, Sub() oVentana.btnComenzar.PerformClick())
+        Assert.Equal({"El dispositivo no está conectado"}, Mensajes)
+    End Sub
+
+    <Fact()>
     Public Sub E_copia_los_txt_de_Enviar_del_dispositivo_en_el_PC()
         Fichero("dispositivo/Datos/Enviar/pedido.txt", "pedido")
         Fichero("dispositivo/Datos/Enviar/otro.dat", "otro")
@@ -70,6 +91,10 @@ Public Class Intercambio
     <Fact()>
     Public Sub D_vacia_la_carpeta_y_descomprime_Enviar_zip_sin_escribir_fuera_de_ella()
         Fichero("pc/viejo.txt", "viejo")
+        ' Without Enviar.zip nothing is deleted.
+        Ejecuta(Ventana(cPC & ",\Datos,D"), Sub() Application.OpenForms(0).Close())
+        Assert.Equal(1, Mensajes.Count)
+        Assert.Equal({cPC & "viejo.txt"}, Directory.GetFiles(cPC))
         Using oZip As New ZipOutputStream(File.Create(cPC & "Enviar.zip"))
             For Each cNombre As String In {"nuevo.txt", "../fuera.txt"}
                 oZip.PutNextEntry(New ZipEntry(cNombre))

@@ -94,6 +94,7 @@ Public Class frmIntercambio
                         Conexion.Dispose()
                         MessageBox.Show("El dispositivo no está conectado", "Error de conexión", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                         Me.Close()
+                        Exit Sub
                     End If
                 End If
             End If
@@ -146,7 +147,7 @@ Public Class frmIntercambio
                 Case "C"
                     ' Ruta is joined without a separator here and in case D, so it must end with
                     ' "\".
-                    Dim s As New ZipOutputStream(File.Create(Ruta & "Traspaso.zip"))
+                    Using s As New ZipOutputStream(File.Create(Ruta & "Traspaso.zip"))
                     Dim directorio As New DirectoryInfo(Ruta)
                     For Each archivo As FileInfo In directorio.GetFiles()
                         ' The archive is written into the same folder it lists, so it is left out
@@ -155,7 +156,7 @@ Public Class frmIntercambio
                             Dim entrada As New ZipEntry(archivo.Name)
                             s.PutNextEntry(entrada)
                             s.SetLevel(6)
-                            Dim foto As New FileStream(archivo.FullName, FileMode.Open, FileAccess.Read)
+                            Using foto As New FileStream(archivo.FullName, FileMode.Open, FileAccess.Read)
                             ' The buffer holds the whole file. An empty file gives an empty
                             ' buffer, and nothing is written for that entry.
                             Dim buffer(foto.Length - 1) As Byte
@@ -166,13 +167,18 @@ Public Class frmIntercambio
                                 i += size
                             End While
                             foto.Close()
+                            End Using
                         End If
                     Next
                     s.Finish()
                     s.Close()
+                    End Using
                 Case "D"
                     Dim archivo As FileInfo
                     Dim directorio As New DirectoryInfo(Ruta)
+                    ' The archive is opened first, so a missing one stops the run before anything is deleted.
+                    Dim entrada As ZipInputStream
+                    entrada = New ZipInputStream(File.OpenRead(Ruta & "Enviar.zip"))
                     For Each archivo In directorio.GetFiles()
                         ' Every file in Ruta except Enviar.zip is deleted before unpacking, so
                         ' earlier files do not block CreateNew.
@@ -181,8 +187,6 @@ Public Class frmIntercambio
                         End If
                     Next
                     Try
-                        Dim entrada As ZipInputStream
-                        entrada = New ZipInputStream(File.OpenRead(Ruta & "Enviar.zip"))
                         Dim carpetaDestino As String = Path.GetDirectoryName(Path.GetFullPath(Ruta & "Enviar.zip"))
                         ' The trailing separator stops a sibling folder from passing the prefix
                         ' test. Without it, "C:\Datos2\a.txt" would match "C:\Datos".
@@ -216,16 +220,18 @@ Public Class frmIntercambio
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
                         exito = False
+                    Finally
+                        entrada.Close()
                     End Try
 Salir:
             End Select
-        Catch ex As RAPIException
+        Catch ex As Exception
             MessageBox.Show(ex.Message)
             exito = False
         End Try
 
-        ' Only import and export open a connection, and it is closed only after a successful run.
-        If exito = True And Tipo.ToUpper <> "C" And Tipo.ToUpper <> "D" Then
+        ' Only import and export open a connection, and it is closed whether or not the run succeeded.
+        If Tipo.ToUpper <> "C" And Tipo.ToUpper <> "D" Then
             Conexion.Disconnect()
             Conexion.Dispose()
         End If
