@@ -23,6 +23,7 @@ Public Class ferBarra
         End Get
         Set(ByVal Value As Integer)
             Me.nInterval = Value
+            Me.Timer.Interval = Value
         End Set
     End Property
 
