@@ -11,6 +11,7 @@ Public Class Copias
 
     Public Sub New()
         Directory.CreateDirectory(cDisco)
+        Environment.SetEnvironmentVariable("NEROLIB_UNIDADES", Nothing)
         Principal.cRutaGestplus = Fichero("gest") & "\"
         Principal.lEsVersion9 = True
         Principal.cCfgFicheroListaGrabar = Fichero("ListaGrabar.txt")
@@ -53,6 +54,9 @@ Public Class Copias
 
     <Fact()>
     Public Sub Grabar_con_Borrar_borra_el_disco_regrabable_antes_de_grabar()
+        ' A CD reader D, which the list of recorders leaves out, comes before recorder E.
+        Environment.SetEnvironmentVariable("NEROLIB_UNIDADES", "dE")
+        Fichero("D:/leido.txt", "del lector")
         Fichero("E:/viejo.txt", "de antes")
         Fichero("gest/nuevo.txt", "de ahora")
         File.WriteAllLines(Principal.cCfgFicheroListaGrabar, {Principal.cRutaGestplus & "nuevo.txt"})
@@ -74,6 +78,7 @@ Public Class Copias
                       "El proceso de borrado ha concluido satisfactoriamente",
                       "El Proceso de grabación ha finalizado correctamente"}, Mensajes)
         Assert.Equal({Path.Combine(cDisco, "nuevo.txt")}, Directory.GetFiles(cDisco))
+        Assert.True(File.Exists(Fichero("D:/leido.txt")))
     End Sub
 
     <Fact()>
@@ -93,18 +98,19 @@ Public Class Copias
         Assert.Equal("empresa 1", Grabado("DATOS/EMP01/ABCDEF01.DAT"))
         Assert.False(File.Exists(Path.Combine(cDisco, "DATOS/EMP01/_TEMPO01.DAT")))
 
-        Fichero("Destino/DATOS/EMP01/ABCDEF01.DAT", "estropeado")
+        ' The destination has DATOS but not yet DATOS/EMP01.
+        Fichero("C:/Destino/DATOS/GENERA00.DAT", "estropeado")
         Restaura("Copia sin comprimir")
-        Assert.Equal("general", File.ReadAllText("Destino/DATOS/GENERA00.DAT"))
-        Assert.Equal("empresa 1", File.ReadAllText("Destino/DATOS/EMP01/ABCDEF01.DAT"))
+        Assert.Equal("general", File.ReadAllText("C:/Destino/DATOS/GENERA00.DAT"))
+        Assert.Equal("empresa 1", File.ReadAllText("C:/Destino/DATOS/EMP01/ABCDEF01.DAT"))
     End Sub
 
-    ''' <summary>Restaurar from recorder E into the folder Destino of the working folder.</summary>
+    ''' <summary>Restaurar from recorder E into the folder C:/Destino of the working folder.</summary>
     Private Sub Restaura(ByVal cCopia As String)
         Dim oRestaura As New frmRestaurar()
         Ejecuta(oRestaura, Sub()
                                Assert.Equal(cCopia, oRestaura.lblFic.Text)
-                               oRestaura.txtDestino.Text = "Destino"
+                               oRestaura.txtDestino.Text = "C:/Destino"
                                oRestaura.btnAceptar.PerformClick()
                                ' After an error the window stays open.
                                If oRestaura.Visible Then oRestaura.Close()
@@ -142,12 +148,28 @@ Public Class Copias
             Directory.Delete(Path.Combine(cPrograma, "DATOS"), True)
         End Try
 
-        Directory.CreateDirectory("Destino")
+        Directory.CreateDirectory("C:/Destino")
         Restaura("Copia.zip")
-        Assert.Equal("configuración", File.ReadAllText("Destino/configur.dat"))
-        Assert.Equal("empresa 3", File.ReadAllText("Destino/DATOS/EMP03/ABCDEF03.DAT"))
-        Assert.Equal("enero", File.ReadAllText("Destino/DATOS/INFORMES/2026/enero.txt"))
-        Assert.False(Directory.Exists("Destino/DATOS/TEMP"))
+        Assert.Equal("configuración", File.ReadAllText("C:/Destino/configur.dat"))
+        Assert.Equal("empresa 3", File.ReadAllText("C:/Destino/DATOS/EMP03/ABCDEF03.DAT"))
+        Assert.Equal("enero", File.ReadAllText("C:/Destino/DATOS/INFORMES/2026/enero.txt"))
+        Assert.False(Directory.Exists("C:/Destino/DATOS/TEMP"))
+    End Sub
+
+    <Fact()>
+    Public Sub HacerCopias_de_otras_carpetas_sin_carpeta_DATOS_avisa_y_graba_lo_demas()
+        Dim oCopia As New frmHacerCopias()
+        Ejecuta(oCopia, Sub()
+                            oCopia.lstEmpresas.SetItemChecked(0, True)
+                            oCopia.chkSubcarpetas.Checked = True
+                            oCopia.txtNom.Text = "Copia"
+                            oCopia.btnAceptar.PerformClick()
+                            ' After an error the window stays open.
+                            If oCopia.Visible Then oCopia.Close()
+                        End Sub, oDialogo:=AddressOf PulsaGrabar)
+        Assert.Equal({"No existe el directorio DATOS. No se añadirá a la copia" & vbNewLine,
+                      "El Proceso de grabación ha finalizado correctamente"}, Mensajes)
+        Assert.Equal({Path.Combine(cDisco, "Copia.zip")}, Directory.GetFiles(cDisco))
     End Sub
 
     <Fact()>
@@ -172,7 +194,7 @@ Public Class Copias
         Fichero("E:/DATOS/GENERA00.DAT", "general")
         Dim oRestaura As New frmRestaurar()
         Ejecuta(oRestaura, Sub()
-                               oRestaura.txtDestino.Text = "Destino"
+                               oRestaura.txtDestino.Text = "C:/Destino"
                                oRestaura.btnAceptar.PerformClick()
                                oRestaura.Close()
                            End Sub)

@@ -109,7 +109,7 @@ Friend Module DLLImports
     Declare Function Dencriptar Lib "ESecure_DLL.dll" (ByVal entrada As String, ByVal llave As String, ByVal encriptar As Boolean, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
 
     '*** Funciones de Firmado XML Strings
-    Declare Function A_Firmar_Str Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal in_string As String, ByVal ruta_in_cert As String, ByVal pw_in_cert As String, ByVal firma_separada As Boolean, ByVal in_string_separado As String, ByVal contrafirmar As Boolean, ByVal salida_string As Byte(), ByVal tam_salida_string As String) As Integer
+    Declare Function A_Firmar_Str Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal in_string As String, ByVal ruta_in_cert As String, ByVal pw_in_cert As String, ByVal firma_separada As Boolean, ByVal in_string_separado As String, ByVal contrafirmar As Boolean, ByVal salida_string As Byte(), ByVal tam_salida_string As Integer) As Integer
     ''' <summary>
     ''' Here tam_salida_string is an Integer giving the length of salida_string, as in the other
     ''' buffer-returning functions.

@@ -54,7 +54,7 @@ Public Class frmBorraCDRW
     ''' </summary>
     Private Sub Timer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer.Tick
         nTiempo = nTiempo + 1 / 10
-        Me.lblTiempo.Text = Num_For(Int(nTiempo / 60), 2) & ":" & Num_For(MathRound(nTiempo Mod 60, 0), 2)
+        Me.lblTiempo.Text = Num_For(Int(MathRound(nTiempo, 0) / 60), 2) & ":" & Num_For(MathRound(nTiempo, 0) Mod 60, 2)
         Me.lblTiempo.Refresh()
     End Sub
 
@@ -105,11 +105,11 @@ Public Class frmBorraCDRW
                 MessageBox.Show(ex.Message, "Borrar disco regrabable", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
                 MessageBox.Show("El disco no es un CD-RW", "Borrar CD", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                ' Only Cancel is re-enabled here, so the user can still leave the dialog.
-                btnCancelar.Enabled = True
-                Me.Timer.Enabled = False
-                Me.Timer.Stop()
             End If
+            ' Only Cancel is re-enabled here, so the user can still leave the dialog.
+            btnCancelar.Enabled = True
+            Me.Timer.Enabled = False
+            Me.Timer.Stop()
         End Try
     End Sub
 

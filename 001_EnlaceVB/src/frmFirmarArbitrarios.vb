@@ -26,7 +26,7 @@ Public Class frmFirmarArbitrarios
             lClaveAutomatica = True
         End If
         If txtCertificado.Text <> "" Then
-            txtPass.Focus()
+            Me.ActiveControl = txtPass
         End If
     End Sub
 

@@ -30,7 +30,7 @@ Public Class frmFirmarPDF
             lClaveAutomatica = True
         End If
         If txtCertificado.Text <> "" Then
-            txtPass.Focus()
+            Me.ActiveControl = txtPass
         End If
     End Sub
 

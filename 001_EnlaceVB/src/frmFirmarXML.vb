@@ -12,7 +12,7 @@ Partial Public Class frmFirmarXML
           txtPass.Text = cClave
           lClaveAutomatica = True
        End If
-       If txtCertificado.Text <> "" Then txtPass.Focus()
+       If txtCertificado.Text <> "" Then Me.ActiveControl = txtPass
     End Sub
 
 

@@ -94,7 +94,7 @@ Public Class frmGrabar
 
         ' Si hemos de borrar el disco, primero lo borramos
         If chkBorrar.Checked Then
-            Dim ddrive As NEROLib.INeroDrive = drives.Item(cmbUnidades.SelectedIndex)
+            Dim ddrive As NEROLib.INeroDrive = Unidad(CStr(cmbUnidades.SelectedItem))
             Dim oBorra As New frmBorraCDRW(ddrive)
             lblStatus.Text = "Borrando disco regrabable"
             oBorra.ShowDialog()
@@ -255,6 +255,17 @@ Public Class frmGrabar
 
     End Function
 
+    ' The drive of a combo entry, found by its letter as the burn finds it: the combo leaves out
+    ' the drives without speeds, so its index is not the drive's.
+    Private Function Unidad(ByVal cEntrada As String) As NEROLib.NeroDrive
+        Dim i As Integer
+        For i = 0 To drives.Count - 1
+            If cEntrada.Substring(0, 1).ToUpper = drives.Item(i).DriveLetter.ToUpper _
+                And InStr(drives.Item(i).DeviceName.Trim.ToUpper, "IMAGE") = 0 Then Return drives.Item(i)
+        Next
+        Return drives.Item(0)
+    End Function
+
     Private Function EsUnidadBuena(ByVal drv As NEROLib.NeroDrive) As Boolean
         Dim Speeds As NEROLib.NeroSpeeds
         Speeds = drv.AvailableSpeeds(0, 257)
@@ -329,7 +340,7 @@ Public Class frmGrabar
                 If cmbUnidades.Items.Count > 0 Then
                     Dim i As Integer
                     For i = 0 To cmbUnidades.Items.Count - 1
-                        Drv = drives.Item(i)
+                        Drv = Unidad(CStr(cmbUnidades.Items(i)))
                         If Drv.DeviceReady Then
                             cmbUnidades.SelectedIndex = i
                             ' Setting i to -1 marks that a ready drive was selected. If the loop

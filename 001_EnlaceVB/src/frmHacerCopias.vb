@@ -197,7 +197,7 @@ Partial Public Class frmHacerCopias
 
             ' The CheckedChanged handlers keep compression on while this box is checked, so
             ' subfolders are only gathered when zipping.
-            If chkSubcarpetas.Checked Then
+            If chkSubcarpetas.Checked And System.IO.Directory.Exists(cRuta) Then
 
                 cDirectorio = New System.IO.DirectoryInfo(cRutaGestplus & "DATOS\")
 
@@ -307,9 +307,13 @@ Partial Public Class frmHacerCopias
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Hacer copias de seguridad", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            oBarra.Close()
-            oBarra.Dispose()
-            oBarra = Nothing
+            If Not sFic Is Nothing Then sFic.Close()
+            If Not sEst Is Nothing Then sEst.Close()
+            If Not oBarra Is Nothing Then
+                oBarra.Close()
+                oBarra.Dispose()
+                oBarra = Nothing
+            End If
         End Try
 
 
@@ -510,6 +514,7 @@ Partial Public Class frmHacerCopias
                     If Asc(cBuffer) = 26 Then Exit Do
                     Me.lstEmpresas.Items.Add(cBuffer)
                 Loop
+                oFic.Close()
             Else
 
                 ' Without a list file, 100 entries are built so that each index equals its

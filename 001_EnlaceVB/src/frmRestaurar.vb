@@ -41,8 +41,8 @@ Public Class frmRestaurar
 			Exit Sub
 		End If
 		
-		' A first letter outside C to Z is refused, so A: and B: cannot be chosen.
-		If Mid(psDestino, 1, 1) <> ":" And InStr("CDEFGHIJKLMNOPQRSTUVWXYZ", Mid(psDestino.ToUpper, 1, 1)) = 0 Then
+		' The path must start with a letter C to Z and ":", so A: and B: cannot be chosen.
+		If Mid(psDestino, 2, 1) <> ":" Or InStr("CDEFGHIJKLMNOPQRSTUVWXYZ", Mid(psDestino.ToUpper, 1, 1)) = 0 Then
 			MessageBox.Show("La ruta debe empezar por una letra de unidad y ':\'", "Restaurar copias", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 			Exit Sub
 		End If
@@ -194,7 +194,7 @@ Public Class frmRestaurar
 
                 If archivos.Length > 0 Then
                     For i = 0 To archivos.Length - 1
-                        If (archivos(i).Name.ToUpper.Trim.EndsWith("CONFIG*.DAT")) Then lCopiaSinComprimir = True
+                        If (archivos(i).Name.ToUpper.Trim Like "*CONFIG*.DAT") Then lCopiaSinComprimir = True
                     Next
                     If lCopiaSinComprimir Then
                         Me.lblFic.Text = "Copia sin comprimir"
@@ -245,8 +245,8 @@ Public Class frmRestaurar
 	End Sub
 	
 	''' <summary>
-	''' Copies every file directly inside cD into cDestino, overwriting existing files; subfolders
-	''' are not copied.
+	''' Copies every file directly inside cD into cDestino, which it creates if missing, overwriting
+	''' existing files; subfolders are not copied.
 	''' </summary>
 	Private Sub RestauraDirectorio(ByVal cD As String, ByVal cDestino As String)
 		
@@ -264,6 +264,7 @@ Public Class frmRestaurar
 		Dim archivos() As FileInfo
 		
 		
+		Directory.CreateDirectory(cDestino)
 		directorio = New DirectoryInfo(cD)
 		archivos = directorio.GetFiles("*.*")
 		For i = 0 To archivos.Length - 1 '-1 porque arrancan del cero

@@ -133,6 +133,7 @@ Public Class frmVerificarFirma
         ' Skips the 19-character name plus two more characters (such as =") because the loop
         ' increments first. If the name is at 100, reading starts at 121 and stops at the next
         ' double quote.
+        If cXML.IndexOf("Validez_de_la_firma") < 0 Then Return cValidez
         iPos = cXML.IndexOf("Validez_de_la_firma") + 20
         Do
             iPos += 1

@@ -1,8 +1,9 @@
 ' Stand-in for Nero's NEROLib, the COM burning library, and the CD/DVD recorder behind it, which
 ' cannot be had here. It holds only the types and members that frmGrabar, frmBorraCDRW and
 ' frmRestaurar call. There is one recorder per letter of the environment variable NEROLIB_UNIDADES
-' (default "E"); the disc in it is the folder that the path "<letter>:\" names (under Mono with
-' MONO_IOMAP=all, the folder "<letter>:" in the working directory), and no folder means no disc.
+' (default "E"); a lower-case letter is a CD reader instead, which offers no writing speeds. The
+' disc in a drive is the folder that the path "<letter>:\" names (under Mono with MONO_IOMAP=all,
+' the folder "<letter>:" in the working directory), and no folder means no disc.
 ' Burning and erasing end before the call returns, raising the same events a real drive raises.
 Imports System.IO
 
@@ -95,7 +96,7 @@ Public Class Nero
         If String.IsNullOrEmpty(cUnidades) Then cUnidades = "E"
         GetDrives = New INeroDrives
         For Each cLetra As Char In cUnidades
-            If Char.IsLetter(cLetra) Then GetDrives.Add(New NeroDrive(Me, cLetra))
+            If Char.IsLetter(cLetra) Then GetDrives.Add(New NeroDrive(Me, cLetra, Char.IsLower(cLetra)))
         Next
     End Function
 
@@ -124,15 +125,17 @@ Public Class NeroDrive
 
     Private ReadOnly oNero As Nero
     Public ReadOnly DriveLetter As String
+    Private ReadOnly lLector As Boolean
 
-    Friend Sub New(ByVal oNeroPadre As Nero, ByVal cLetra As Char)
+    Friend Sub New(ByVal oNeroPadre As Nero, ByVal cLetra As Char, ByVal lSoloLectura As Boolean)
         oNero = oNeroPadre
-        DriveLetter = cLetra.ToString
+        DriveLetter = Char.ToUpper(cLetra).ToString
+        lLector = lSoloLectura
     End Sub
 
     Public ReadOnly Property DeviceName() As String
         Get
-            Return "Grabadora " & DriveLetter
+            Return If(lLector, "Lector ", "Grabadora ") & DriveLetter
         End Get
     End Property
 
@@ -151,6 +154,7 @@ Public Class NeroDrive
 
     Public Function AvailableSpeeds(ByVal nModo As Integer, ByVal nTipo As NERO_MEDIA_TYPE) As NeroSpeeds
         AvailableSpeeds = New NeroSpeeds
+        If lLector Then Exit Function
         For Each nVelocidad As Integer In New Integer() {600, 1200, 2400, 4800}
             AvailableSpeeds.Add(nVelocidad)
         Next
