@@ -62,7 +62,6 @@ Public Class frmIntercambio
     Private Sub btnComenzar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnComenzar.Click
         'Establece la barra de progreso al valor minimo y
         'comenzar el proceso de copia de archivos
-        Dim exito As Boolean = True
         Cursor.Current = Cursors.WaitCursor
         btnComenzar.Visible = False
         btnCancelar.Visible = False
@@ -204,7 +203,7 @@ Public Class frmIntercambio
                                     Continue Do
                                 End If
                                 ' CreateNew throws if the file already exists. That error reaches
-                                ' the outer Catch, which shows it and sets exito to False.
+                                ' the outer Catch, which shows it.
                                 Dim foto As New FileStream(destino, FileMode.CreateNew, FileAccess.Write)
                                 Dim buffer(2048) As Byte
                                 Dim size As Integer = entrada.Read(buffer, 0, buffer.Length)
@@ -219,7 +218,6 @@ Public Class frmIntercambio
                         Loop
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
-                        exito = False
                     Finally
                         entrada.Close()
                     End Try
@@ -227,7 +225,6 @@ Salir:
             End Select
         Catch ex As Exception
             MessageBox.Show(ex.Message)
-            exito = False
         End Try
 
         ' Only import and export open a connection, and it is closed whether or not the run succeeded.

@@ -96,7 +96,7 @@ Public Class Nero
         If String.IsNullOrEmpty(cUnidades) Then cUnidades = "E"
         GetDrives = New INeroDrives
         For Each cLetra As Char In cUnidades
-            If Char.IsLetter(cLetra) Then GetDrives.Add(New NeroDrive(Me, cLetra, Char.IsLower(cLetra)))
+            If Char.IsLetter(cLetra) Then GetDrives.Add(New NeroDrive(Me, cLetra))
         Next
     End Function
 
@@ -127,10 +127,10 @@ Public Class NeroDrive
     Public ReadOnly DriveLetter As String
     Private ReadOnly lLector As Boolean
 
-    Friend Sub New(ByVal oNeroPadre As Nero, ByVal cLetra As Char, ByVal lSoloLectura As Boolean)
+    Friend Sub New(ByVal oNeroPadre As Nero, ByVal cLetra As Char)
         oNero = oNeroPadre
         DriveLetter = Char.ToUpper(cLetra).ToString
-        lLector = lSoloLectura
+        lLector = Char.IsLower(cLetra)
     End Sub
 
     Public ReadOnly Property DeviceName() As String
