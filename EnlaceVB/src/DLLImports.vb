@@ -22,58 +22,58 @@ Friend Module DLLImports
     Declare Function guarda_opciones_predefinidas Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini As String) As Integer
 
     '*** Funciones de Cifrado PDF
-    Declare Function Cifrar_Cert Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_in_cert As String, ByVal txtContraseñaPDF_in_cert As String) As Integer
+    Declare Function Cifrar_Cert Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_in_cert As String, ByVal pw_in_cert As String) As Integer
     ''' <summary>
     ''' The _Simple variants take no options file and no certificate path or password, only the file
     ''' arguments.
     ''' </summary>
     Declare Function Cifrar_Cert_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String) As Integer
-    Declare Function Cifrar_Sin_Cert Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal txtContraseñaPDF_in_fichero As String) As Integer
-    Declare Function Cifrar_Sin_Cert_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal txtContraseñaPDF_in_fichero As String) As Integer
+    Declare Function Cifrar_Sin_Cert Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal pw_in_fichero As String) As Integer
+    Declare Function Cifrar_Sin_Cert_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal pw_in_fichero As String) As Integer
 
     '*** Funciones de Firmado PDF
-    Declare Function Firmar_Cert Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini_opciones As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal txtContraseñaPDF_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal in_autor As String, <MarshalAs(UnmanagedType.LPStr)> ByVal in_razon As String, <MarshalAs(UnmanagedType.LPStr)> ByVal in_contact As String, <MarshalAs(UnmanagedType.LPStr)> ByVal in_location As String, ByVal in_cifrar As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal in_cifrar_pw As String, ByVal in_certificar As Boolean) As Integer
+    Declare Function Firmar_Cert Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini_opciones As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal pw_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal in_autor As String, <MarshalAs(UnmanagedType.LPStr)> ByVal in_razon As String, <MarshalAs(UnmanagedType.LPStr)> ByVal in_contact As String, <MarshalAs(UnmanagedType.LPStr)> ByVal in_location As String, ByVal in_cifrar As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal in_cifrar_pw As String, ByVal in_certificar As Boolean) As Integer
     Declare Function Firmar_Cert_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal in_autor As String, ByVal in_razon As String, ByVal in_contact As String, ByVal in_location As String, ByVal in_cifrar As Integer, ByVal in_cifrar_pw As String, ByVal in_certificar As Boolean) As Integer
 
     '*** Funciones de Verificación PDF
-    Declare Function Verificar Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini_opciones As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal txtContraseñaPDF_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal txtContraseñaPDF_in_pdf As String, ByVal salida As Byte(), ByVal tam_salida As Integer) As Integer
-    Declare Function Verificar_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal txtContraseñaPDF_in_pdf As String, ByVal salida As Byte(), ByVal tam_salida As Integer) As Integer
+    Declare Function Verificar Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini_opciones As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal pw_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal pw_in_pdf As String, ByVal salida As Byte(), ByVal tam_salida As Integer) As Integer
+    Declare Function Verificar_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal pw_in_pdf As String, ByVal salida As Byte(), ByVal tam_salida As Integer) As Integer
 
     '*** Funciones de Firmado
-    Declare Function A_Firmar Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini_opciones As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_out_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal Password_in_cert As String, ByVal chkFirmaSeparada As Boolean, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero_Separado As String, ByVal contrafirma As Boolean) As Integer
-    Declare Function A_Firmar_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal chkFirmaSeparada As Boolean, ByVal ruta_in_fichero_Separado As String, ByVal contrafirma As Boolean) As Integer
+    Declare Function A_Firmar Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini_opciones As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_out_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal Password_in_cert As String, ByVal firma_separada As Boolean, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero_Separado As String, ByVal contrafirma As Boolean) As Integer
+    Declare Function A_Firmar_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal firma_separada As Boolean, ByVal ruta_in_fichero_Separado As String, ByVal contrafirma As Boolean) As Integer
 
     '*** Funciones de Contrafirma
-    Declare Function A_ContraFirmar Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal ruta_in_cert As String, ByVal txtContraseñaPDF_in_cert As String) As Integer
+    Declare Function A_ContraFirmar Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal ruta_in_cert As String, ByVal pw_in_cert As String) As Integer
     Declare Function A_ContraFirmar_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String) As Integer
 
     '*** Funciones de Verificación
     Declare Function A_PreVerificar_Separado Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String) As Integer
-    Declare Function A_Verificar Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal ruta_in_cert As String, ByVal txtContraseñaPDF_in_cert As String, ByVal hacer_ex As Boolean, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
+    Declare Function A_Verificar Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal ruta_in_cert As String, ByVal pw_in_cert As String, ByVal hacer_ex As Boolean, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
     Declare Function A_Verificar_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal hacer_ex As Boolean, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
-    Declare Function A_Verificar_Separado Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini_opciones As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_fichero_orig As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal txtContraseñaPDF_in_cert As String, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
+    Declare Function A_Verificar_Separado Lib "ESecure_DLL.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal ruta_ini_opciones As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_fichero As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_fichero_orig As String, <MarshalAs(UnmanagedType.LPStr)> ByVal ruta_in_cert As String, <MarshalAs(UnmanagedType.LPStr)> ByVal pw_in_cert As String, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
     Declare Function A_Verificar_Separado_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal ruta_fichero_orig As String, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
 
     '*** Funciones de Cifrado
-    Declare Function A_Cifrar Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal ruta_in_cert As String, ByVal txtContraseñaPDF_in_cert As String) As Integer
+    Declare Function A_Cifrar Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal ruta_in_cert As String, ByVal pw_in_cert As String) As Integer
     Declare Function A_Cifrar_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String) As Integer
 
     '*** Funciones de DesCifrado
-    Declare Function A_DesCifrar Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal ruta_in_cert As String, ByVal txtContraseñaPDF_in_cert As String) As Integer
+    Declare Function A_DesCifrar Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal ruta_in_cert As String, ByVal pw_in_cert As String) As Integer
     Declare Function A_DesCifrar_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String) As Integer
 
     '*** Funciones de Encriptado / Desencriptado Simetrico
     Declare Function A_Dencriptar Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal llave As String, ByVal encriptar As Boolean) As Integer
 
     '*** Funciones de Firma FIR64
-    Declare Function A_Firmar_FIR64 Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal ruta_in_cert As String, ByVal txtContraseñaPDF_in_cert As String) As Integer
+    Declare Function A_Firmar_FIR64 Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal ruta_in_cert As String, ByVal pw_in_cert As String) As Integer
     Declare Function A_Firmar_FIR64_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String) As Integer
-    Declare Function A_Verificar_FIR64 Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal ruta_in_cert As String, ByVal txtContraseñaPDF_in_cert As String, ByVal hacer_ex As Boolean, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
+    Declare Function A_Verificar_FIR64 Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal ruta_in_cert As String, ByVal pw_in_cert As String, ByVal hacer_ex As Boolean, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
     Declare Function A_Verificar_FIR64_Simple Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String, ByVal ruta_out_fichero As String, ByVal hacer_ex As Boolean, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
     Declare Function A_PreVerificar_FIR64 Lib "ESecure_DLL.dll" (ByVal ruta_in_fichero As String) As Integer
 
     '*** Funciones de Almacen
-    Declare Function Almacen_Anadir_Cert Lib "ESecure_DLL.dll" (ByVal ruta_in_cert As String, ByVal txtContraseñaPDF_in_cert As String) As Integer
+    Declare Function Almacen_Anadir_Cert Lib "ESecure_DLL.dll" (ByVal ruta_in_cert As String, ByVal pw_in_cert As String) As Integer
     Declare Function Almacen_Quitar_Cert Lib "ESecure_DLL.dll" (ByVal indice As Integer) As Integer
     ''' <summary>
     ''' Returns the number of certificates in the store. The Indice arguments of the other store
@@ -103,7 +103,7 @@ Friend Module DLLImports
     Declare Function LCoger_ID Lib "ESecure_DLL.dll" (ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
 
     '*** Funciones de Validación Certificados
-    Declare Function Validar Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_pfx As String, ByVal txtContraseñaPDF_in_pfx As String, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
+    Declare Function Validar Lib "ESecure_DLL.dll" (ByVal ruta_ini_opciones As String, ByVal ruta_in_pfx As String, ByVal pw_in_pfx As String, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer
 
     '*** Funciones de Encriptado / Desencriptado mediante llave simetrica
     Declare Function Dencriptar Lib "ESecure_DLL.dll" (ByVal entrada As String, ByVal llave As String, ByVal encriptar As Boolean, ByVal salida() As Byte, ByVal tam_salida As Integer) As Integer

@@ -207,14 +207,14 @@ EXPORTA int Inicializar_INI(const char *ruta_ini)
 }
 
 EXPORTA int A_Firmar(const char *ruta_ini_opciones, const char *ruta_in_fichero, const char *ruta_out_fichero,
-                     const char *ruta_in_cert, const char *Password_in_cert, int chkFirmaSeparada,
+                     const char *ruta_in_cert, const char *Password_in_cert, int firma_separada,
                      const char *ruta_in_fichero_Separado, int contrafirma)
 {
     if (!opciones_legibles(ruta_ini_opciones)) return ERR_OPCIONES;
     Bloque doc, firma;
     char firmante[256];
-    if (!lee_fichero(chkFirmaSeparada ? ruta_in_fichero_Separado : ruta_in_fichero, &doc)) return ERR_GENERAL;
-    int r = firma_cms(ruta_in_cert, Password_in_cert, doc.datos, doc.tam, chkFirmaSeparada, &firma, firmante, sizeof firmante);
+    if (!lee_fichero(firma_separada ? ruta_in_fichero_Separado : ruta_in_fichero, &doc)) return ERR_GENERAL;
+    int r = firma_cms(ruta_in_cert, Password_in_cert, doc.datos, doc.tam, firma_separada, &firma, firmante, sizeof firmante);
     free(doc.datos);
     if (r) return r;
     r = escribe_partes(ruta_out_fichero, &firma, 1);
