@@ -62,7 +62,7 @@ Public Class frmFirmarArbitrarios
         End If
     End Sub
 
-    Private Sub btnBuscarCert_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBuscarCert.Click
+    Private Sub btnBuscarCert_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBuscarCert.Click
         oDlgBuscarCert.Filter = "Intercambio de información personal (*.pfx, *.p12)|*.pfx;*.p12|X.509 Certificado (*.cer, *.crt)|*.cer;*.crt|PKCS#7 Certificados (*.p7b)|*.p7b|Todos los archivos (*.*)|*.*"
         If oDlgBuscarCert.ShowDialog = DialogResult.OK Then
             txtCertificado.Text = oDlgBuscarCert.FileName

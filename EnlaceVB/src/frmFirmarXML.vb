@@ -76,7 +76,7 @@ Partial Public Class frmFirmarXML
        End If
     End Sub
 
-    Private Sub btnBuscarCert_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBuscarCert.Click
+    Private Sub btnBuscarCert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBuscarCert.Click
        oDlgBuscarCert.Filter = "Intercambio de información personal (*.pfx, *.p12)|*.pfx;*.p12" & _
                                "|X.509 Certificado (*.cer, *.crt)|*.cer;*.crt" & _
                                "|PKCS#7 Certificados (*.p7b)|*.p7b" & _

@@ -280,7 +280,7 @@ Public Class frmGrabar
     Private Function CargaVelocidades(ByVal nUnidad As Integer)
         Dim Speeds As NEROLib.NeroSpeeds
         Dim iCount As Integer
-        Dim lSpeedAnteriora As Integer
+        Dim lSpeedAnterior As Integer
         Dim s As Long
         Dim nSpeed As Integer
         For iCount = 0 To drives.Count - 1
@@ -299,13 +299,13 @@ Public Class frmGrabar
                 For iCount = Speeds.Count - 1 To 0 Step -1
                     ' Skips a speed equal to the one just added, so consecutive duplicates appear
                     ' once. The list starts from the last speed.
-                    If CStr(Speeds.Item(iCount)) <> lSpeedAnteriora Then
+                    If CStr(Speeds.Item(iCount)) <> lSpeedAnterior Then
                         s = Val(CStr(Speeds.Item(iCount)))
                         ' Divides KB/s by 150, the 1x CD rate. Assigning to Integer rounds, so
                         ' 1200 gives 8 and 1000 gives 7.
                         nSpeed = s / 150
                         cmbVelocidad.Items.Add(nSpeed.ToString.PadLeft(2) & "x " & Speeds.Item(iCount) & " (KB/s)")
-                        lSpeedAnteriora = Speeds.Item(iCount)
+                        lSpeedAnterior = Speeds.Item(iCount)
                     End If
                 Next
                 ' Guarantees at least one entry when every reported speed was skipped.

@@ -20,22 +20,22 @@ Public Class frmIntercambio
 
     Dim Comando As String = Command()
     Dim Cadena As String
-    Dim Array(1) As String
+    Dim Campos(1) As String
     Dim Ruta As String
     Dim DirectorioPDA As String
     Dim Tipo As String
     Dim Conexion As New RAPI
 
-    Private Sub frmConexion_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmIntercambio_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Cadena = Comando
             ' The command line is "Ruta,DirectorioPDA,Tipo". If there are fewer than three fields,
             ' an exception is raised and its message is shown. A comma inside a path shifts the
             ' fields.
-            Array = Cadena.Split(","c)
-            Ruta = Array(0)
-            DirectorioPDA = Array(1)
-            Tipo = Array(2)
+            Campos = Cadena.Split(","c)
+            Ruta = Campos(0)
+            DirectorioPDA = Campos(1)
+            Tipo = Campos(2)
 
             If Tipo.ToUpper = "I" Then
                 Me.Text = "Importación de archivos"
@@ -155,17 +155,17 @@ Public Class frmIntercambio
                             Dim entrada As New ZipEntry(archivo.Name)
                             s.PutNextEntry(entrada)
                             s.SetLevel(6)
-                            Using foto As New FileStream(archivo.FullName, FileMode.Open, FileAccess.Read)
+                            Using fichero As New FileStream(archivo.FullName, FileMode.Open, FileAccess.Read)
                             ' The buffer holds the whole file. An empty file gives an empty
                             ' buffer, and nothing is written for that entry.
-                            Dim buffer(foto.Length - 1) As Byte
+                            Dim buffer(fichero.Length - 1) As Byte
                             Dim i As Integer = 0
-                            While i < foto.Length
-                                Dim size As Integer = foto.Read(buffer, 0, buffer.Length)
+                            While i < fichero.Length
+                                Dim size As Integer = fichero.Read(buffer, 0, buffer.Length)
                                 s.Write(buffer, 0, size)
                                 i += size
                             End While
-                            foto.Close()
+                            fichero.Close()
                             End Using
                         End If
                     Next
@@ -204,14 +204,14 @@ Public Class frmIntercambio
                                 End If
                                 ' CreateNew throws if the file already exists. That error reaches
                                 ' the outer Catch, which shows it.
-                                Dim foto As New FileStream(destino, FileMode.CreateNew, FileAccess.Write)
+                                Dim fichero As New FileStream(destino, FileMode.CreateNew, FileAccess.Write)
                                 Dim buffer(2048) As Byte
                                 Dim size As Integer = entrada.Read(buffer, 0, buffer.Length)
                                 Do While (size > 0)
-                                    foto.Write(buffer, 0, size)
+                                    fichero.Write(buffer, 0, size)
                                     size = entrada.Read(buffer, 0, buffer.Length)
                                 Loop
-                                foto.Close()
+                                fichero.Close()
                             Catch ex As NullReferenceException
                                 GoTo Salir
                             End Try

@@ -53,7 +53,7 @@ Public Class ferBarra
         Me.Intervalo = Me.nInterval
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ferBarra_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lblStatus.Text = cTxtLabel
         Timer.Enabled = True
         Timer.Start()
