@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On 
-Imports System.Web.UI.WebControls
 ''' <summary>
 ''' Shows the file, the library's result code and its report. cTipFic is "P" for PDF, "X" for
 ''' embedded XML or "A" for a detached signature. Any other value leaves the labels empty.
@@ -56,7 +55,6 @@ Public Class frmVerificarFirma
     Private Sub frmVerificarFirma_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
         Dim cBuffer() As Byte, lRet As Integer, nMBuffer As Integer
-        Dim axml As New Xml
 
         ' Activated fires again whenever the window regains focus, as after the message boxes
         ' below. The flag is set before verifying so this runs only once.
@@ -128,7 +126,7 @@ Public Class frmVerificarFirma
     Private Function BuscaValidezDeLaFirma(ByVal cXML As String) As String
 
         Dim iPos As Integer, cValidez As String = ""
-        Dim X As Char, cVal As String = ""
+        Dim X As Char
 
         ' Skips the 19-character name plus two more characters (such as =") because the loop
         ' increments first. If the name is at 100, reading starts at 121 and stops at the next
