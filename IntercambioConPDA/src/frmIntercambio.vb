@@ -19,8 +19,7 @@ Public Class frmIntercambio
     End Sub
 
     Dim Comando As String = Command()
-    Dim Cadena As String
-    Dim Campos(1) As String
+    Dim Campos() As String
     Dim Ruta As String
     Dim DirectorioPDA As String
     Dim Tipo As String
@@ -28,11 +27,10 @@ Public Class frmIntercambio
 
     Private Sub frmIntercambio_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Cadena = Comando
             ' The command line is "Ruta,DirectorioPDA,Tipo". If there are fewer than three fields,
             ' an exception is raised and its message is shown. A comma inside a path shifts the
             ' fields.
-            Campos = Cadena.Split(","c)
+            Campos = Comando.Split(","c)
             Ruta = Campos(0)
             DirectorioPDA = Campos(1)
             Tipo = Campos(2)
@@ -50,9 +48,7 @@ Public Class frmIntercambio
             ' Compressing and decompressing need no device, so they start at once. Import and
             ' export wait for Comenzar.
             If Tipo.ToUpper = "D" Or Tipo.ToUpper = "C" Then
-                Dim Boton As New Button
-                Dim nada As New EventArgs
-                btnComenzar_Click(Boton, nada)
+                btnComenzar_Click(btnComenzar, e)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -133,7 +129,7 @@ Public Class frmIntercambio
                     ' Cargamos los archivos de la carpeta Enviar del PDA
                     ' y los copiamos al escritorio del PC
                     Dim Archivos As FileList = Conexion.EnumFiles(DirectorioPDA & "\Enviar\*.txt")
-                    Dim i As Object
+                    Dim i As Integer
                     For i = 0 To Archivos.Count - 1
                         ' The desktop path comes first and the device path second.
                         Conexion.CopyFileFromDevice(Ruta & "\" & Archivos(i).FileName, DirectorioPDA & "\Enviar\" & Archivos(i).FileName, True)
