@@ -33,7 +33,7 @@ Partial Public Class frmHacerCopias
         Dim oBarra As New soldaVex.ferBarra("Preparando la copia de seguridad")
         Dim I As Integer
 
-        Dim cRutaEmp, cBarra, cRutaGestplus As String
+        Dim cRutaEmp, cRutaGestplus As String
 
         Try
 
@@ -52,8 +52,7 @@ Partial Public Class frmHacerCopias
 
             End If
 
-            If lstEmpresas.CheckedIndices.Count = 0 And Not chkConfig.Checked And Not chkSubcarpetas.Checked _
-                And Not chkSubcarpetas.Checked Then
+            If lstEmpresas.CheckedIndices.Count = 0 And Not chkConfig.Checked And Not chkSubcarpetas.Checked Then
                 MessageBox.Show("Debe marcar alguna empresa o alguna opción para realizar la copia", "Hacer copias de seguridad", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             End If
@@ -373,7 +372,6 @@ Partial Public Class frmHacerCopias
     Private Function VerificaRutaEmpresas() As Boolean
         Dim nEmpresa As Integer
         Dim cDir As System.IO.DirectoryInfo
-        Dim cFicheros() As System.IO.FileInfo
 
         For Each nEmpresa In lstEmpresas.CheckedIndices
 
@@ -381,14 +379,10 @@ Partial Public Class frmHacerCopias
 
                 cDir = New System.IO.DirectoryInfo(Principal.cRutaGestplus & "DATOS\EMP" & Principal.Num_For(nEmpresa, 2))
 
-                If cDir.Exists Then
-                    cFicheros = cDir.GetFiles
-                End If
-
                 ' OrElse keeps GetFiles from being called on a folder that does not exist.
                 If Not cDir.Exists OrElse cDir.GetFiles.Length = 0 Then
 
-                    Dim resultado As New DialogResult
+                    Dim resultado As DialogResult
 
                     resultado = MessageBox.Show("No existe el directorio de la empresa " & Principal.Num_For(nEmpresa, 2) & _
                             "." & vbCrLf & "¿ Desea realizar la copia sin los datos de esta empresa ?", "Hacer Copias de Seguridas", MessageBoxButtons.YesNo, _
@@ -417,7 +411,7 @@ Partial Public Class frmHacerCopias
     ''' Adds every file in cPath, then recurses into each subfolder. It writes through sFic and
     ''' sEst, so they must already be open.
     ''' </summary>
-    Private Function CopiaDirectorio(ByVal cPath As String)
+    Private Sub CopiaDirectorio(ByVal cPath As String)
 
         Dim cDirectorio As System.IO.DirectoryInfo
         cDirectorio = New System.IO.DirectoryInfo(cPath)
@@ -453,7 +447,7 @@ Partial Public Class frmHacerCopias
         cDirectorio = Nothing
         cFiles = Nothing
 
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Skips names starting with "_" or "¦", USUARI00.DAT, SQLDIREN.DAT and .TRA files. For
@@ -461,7 +455,7 @@ Partial Public Class frmHacerCopias
     ''' cRutaGestplus to cText2. Each entry ends in CR LF, so both lists get one line per file
     ''' in the same order.
     ''' </summary>
-    Private Function GeneraFicheros(ByVal cFiles() As System.IO.FileInfo, ByVal cRuta As String, ByRef cText As String, ByRef cText2 As String)
+    Private Sub GeneraFicheros(ByVal cFiles() As System.IO.FileInfo, ByVal cRuta As String, ByRef cText As String, ByRef cText2 As String)
 
         Dim I As Integer
 
@@ -473,32 +467,32 @@ Partial Public Class frmHacerCopias
                 cFiles(I).Name.ToUpper.Trim <> "USUARI00.DAT" And cFiles(I).Name.ToUpper.Trim <> "SQLDIREN.DAT" _
                 AndAlso cFiles(I).Extension.ToUpper <> ".TRA" Then
 
-                cText = cText & cRuta & cFiles(I).Name.Trim & vbCr & vbLf
+                cText = cText & cRuta & cFiles(I).Name.Trim & vbCrLf
                 ' With cRutaGestplus "C:\G\", the folder "C:\G\DATOS\EMP03\" is written as
                 ' "DATOS\EMP03\". The root itself is written as "\".
                 If cRuta.Replace(Principal.cRutaGestplus, "").Trim = "" Then
-                    cText2 = cText2 & "\" & vbCr & vbLf
+                    cText2 = cText2 & "\" & vbCrLf
                 Else
-                    cText2 = cText2 & cRuta.Replace(Principal.cRutaGestplus, "").Trim & vbCr & vbLf
+                    cText2 = cText2 & cRuta.Replace(Principal.cRutaGestplus, "").Trim & vbCrLf
                 End If
 
             End If
 
         Next
 
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Also affects item 00, the general files.
     ''' </summary>
-    Private Function MarcaDesmarca(ByVal Action As Boolean)
+    Private Sub MarcaDesmarca(ByVal Action As Boolean)
         Dim I As Integer
         For I = 0 To lstEmpresas.Items.Count - 1
             lstEmpresas.SetItemChecked(I, Action)
         Next
-    End Function
+    End Sub
 
-    Private Function CargaListaEmpresas()
+    Private Sub CargaListaEmpresas()
         Try
             Dim oFic As System.IO.StreamReader
             Dim cBuffer As String
@@ -508,7 +502,7 @@ Partial Public Class frmHacerCopias
                 ' Stops at an empty line, at end of file (ReadLine returns Nothing, which
                 ' equals ""), or at a line starting with character 26, the Ctrl-Z end-of-file
                 ' marker.
-                Do Until 1 = 0
+                Do
                     cBuffer = oFic.ReadLine()
                     If cBuffer = "" Then Exit Do
                     If Asc(cBuffer) = 26 Then Exit Do
@@ -528,7 +522,7 @@ Partial Public Class frmHacerCopias
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Hacer copias de seguridad", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-    End Function
+    End Sub
 
 #End Region
 
