@@ -216,7 +216,7 @@ Public Class frmGrabar
             ' Grabamos el disco ISO
             drive.BurnIsoAudioCD("", "", False, oISO, Nothing, Nothing, flags, lVelocidad, 257)
         Catch ex As Exception
-            MessageBox.Show(ex.Message & Chr(13) & Chr(10) & "No se ha podido completar la grabación", "Grabar CD", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message & vbCrLf & "No se ha podido completar la grabación", "Grabar CD", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' On any error the burn is aborted and the controls are restored before closing.
             nero.Abort()
             HabilitarDesHabilitar(True)
@@ -237,7 +237,7 @@ Public Class frmGrabar
     ''' Action = False locks every input and the close box so the dialog can't be closed or changed
     ''' while burning. It also sets the preparing message.
     ''' </summary>
-    Public Function HabilitarDesHabilitar(ByVal Action As Boolean)
+    Public Sub HabilitarDesHabilitar(ByVal Action As Boolean)
         If Not Action Then
             lblStatus.Text = "Preparandose para grabar"
         End If
@@ -253,7 +253,7 @@ Public Class frmGrabar
         picVel.Enabled = Action
         Me.ControlBox = Action
 
-    End Function
+    End Sub
 
     ' The drive of a combo entry, found by its letter as the burn finds it: the combo leaves out
     ' the drives without speeds, so its index is not the drive's.
@@ -277,7 +277,7 @@ Public Class frmGrabar
     End Function
 
     ' Función que carga las velocidades posibles de grabación
-    Private Function CargaVelocidades(ByVal nUnidad As Integer)
+    Private Sub CargaVelocidades(ByVal nUnidad As Integer)
         Dim Speeds As NEROLib.NeroSpeeds
         Dim iCount As Integer
         Dim lSpeedAnterior As Integer
@@ -318,10 +318,10 @@ Public Class frmGrabar
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Grabar CD", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-    End Function
+    End Sub
 
     ' Función que carga las unidades de grabación disponibles
-    Private Function CargaUnidades()
+    Private Sub CargaUnidades()
         Dim Drv As NEROLib.NeroDrive
         Dim iCount As Integer
         Cursor.Current = Cursors.WaitCursor
@@ -363,7 +363,7 @@ Public Class frmGrabar
 
         Cursor.Current = Cursors.Default
 
-    End Function
+    End Sub
 
     Private Function BuscaFicherosParaGrabar() As String
         Dim cCadena As String = ""
@@ -373,7 +373,6 @@ Public Class frmGrabar
         oArchiv = New StreamReader(cCfgFicheroListaGrabar)
         Dim cLinea As String
         Do
-            cLinea = ""
             cLinea = oArchiv.ReadLine
             ' Reading stops at the first empty line or Ctrl-Z (26) marker. End of file also stops
             ' it, since Nothing compares equal to "". Lines after a blank line are ignored.
@@ -399,7 +398,6 @@ Public Class frmGrabar
             oArchiv = New StreamReader(cCfgFicheroEstructura)
             Dim cLinea As String
             Do
-                cLinea = ""
                 cLinea = oArchiv.ReadLine
                 If cLinea = "" OrElse Asc(cLinea) = 26 Then Exit Do
                 cCadena &= cLinea & "|"
