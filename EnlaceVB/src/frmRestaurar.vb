@@ -55,7 +55,7 @@ Public Class frmRestaurar
 		' the attributes set after each copy.
 		Me.txtDestino.Text = Path.GetFullPath(Me.txtDestino.Text)
 		
-		dRespuesta = MessageBox.Show("Se va a restaurar la copia de seguridad en el carpeta seleccionada." & Chr(13) & "Los archivos existentes en dicho directorio se sobreescribirán." & Chr(13) & "¿ Desea continuar ?", "Restaurar copias", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
+		dRespuesta = MessageBox.Show("Se va a restaurar la copia de seguridad en el carpeta seleccionada." & vbCr & "Los archivos existentes en dicho directorio se sobreescribirán." & vbCr & "¿ Desea continuar ?", "Restaurar copias", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
 		' Closing the box with its X button also returns Cancel.
 		If dRespuesta = System.Windows.Forms.DialogResult.No Or dRespuesta = System.Windows.Forms.DialogResult.Cancel Then
 			Exit Sub
@@ -93,7 +93,6 @@ Public Class frmRestaurar
 				
 			Else 'copia comprimida
 				
-				Dim aFicheros() As String
 				Dim path As String 'unidad y carpeta origen
 				Dim archivo As String 'copia a restaurar
 				path = Me.drives.Item(Me.cmbUnidades.SelectedIndex).DriveLetter & ":\"
@@ -101,7 +100,7 @@ Public Class frmRestaurar
 				' "COPIA".
 				archivo = Me.lblFic.Text.Trim.ToUpper.Replace(".ZIP", "")
 				'7.0 - PROGRAMA y 1.0 DATOS
-				Zip.WinZip(aFicheros, path, "D", archivo, psDestino)
+				Zip.WinZip(Nothing, path, "D", archivo, psDestino)
 				
 			End If
 			
@@ -258,7 +257,6 @@ Public Class frmRestaurar
 		
 		Dim i As Integer
 		Dim cFichero As String
-		Dim oFich As FileInfo
 		Dim oFich2 As FileInfo
 		Dim directorio As DirectoryInfo
 		Dim archivos() As FileInfo
@@ -271,7 +269,6 @@ Public Class frmRestaurar
 			' Keeps the progress window responsive between files.
 			System.Windows.Forms.Application.DoEvents()
 			cFichero = archivos(i).Name.Trim
-			oFich = New FileInfo(cDestino & cFichero)
 			archivos(i).CopyTo(cDestino & cFichero, True)
 			oFich2 = New FileInfo(cDestino & cFichero)
 			' Copied files keep their source attributes, and files read from a disc are usually
@@ -287,17 +284,15 @@ Public Class frmRestaurar
 	''' <summary>
 	''' Fills the combo from the Nero drive list and selects the first ready drive.
 	''' </summary>
-	Private Function CargaUnidades()
-        Dim cMensajeError As String
+	Private Sub CargaUnidades()
         Dim drive As NEROLib.NeroDrive
         Dim i, j As Integer
-        cMensajeError = ""
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
         Me.cmbUnidades.Items.Clear()
         Try
-            Me.drives = nero.GetDrives(CType(1024, NEROLib.NERO_MEDIA_TYPE))
+            Me.drives = nero.GetDrives(1024)
             If Me.drives.Count > 0 Then
                 For i = 0 To Me.drives.Count - 1
                     ' Drives whose name contains "IMAGE RECORDER" are left out of the list.
@@ -337,6 +332,6 @@ Public Class frmRestaurar
         
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         
-    End Function
+    End Sub
 	
 End Class
