@@ -43,10 +43,10 @@ Public Class frmFirmarArbitrarios
 
     Private Sub btnFirmar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFirmar.Click
         Principal.InicializaDLL()
-        Dim x As Integer = DLLImports.A_Firmar(Me.cFicCfg, Me.cFicFirmar, Me.cFicFirmado, txtCertificado.Text, txtPass.Text, True, Me.cFicFirmar, False)
+        Dim nError As Integer = DLLImports.A_Firmar(Me.cFicCfg, Me.cFicFirmar, Me.cFicFirmado, txtCertificado.Text, txtPass.Text, True, Me.cFicFirmar, False)
         ' Any nonzero result is a library error code, turned into text by MensajeDLL.
-        If x <> 0 Then
-            Dim cMsg As String = DLLImports.MensajeDLL(x)
+        If nError <> 0 Then
+            Dim cMsg As String = DLLImports.MensajeDLL(nError)
             MessageBox.Show(cMsg, "Firma Digital", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
             ' Interactive failures keep the form open for another try; unattended ones end the
             ' application.

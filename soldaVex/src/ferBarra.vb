@@ -47,10 +47,8 @@ Public Class ferBarra
 
         'Add any initialization after the InitializeComponent() call
         cTxtLabel = cTextLabel
-        Me.nInterval = nInter
-        Me.nIncremento = nInc
-        Me.Incremento = Me.nIncremento
-        Me.Intervalo = Me.nInterval
+        Me.Incremento = nInc
+        Me.Intervalo = nInter
     End Sub
 
     Private Sub ferBarra_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
